@@ -14,8 +14,9 @@ if [ -n "$fehlt" ]; then
 fi
 dotnet build src -c Release -nologo -v q
 dotnet build tests -c Release -nologo -v q
+source stubs/dienste.sh
 pakete=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 # The tests save settings and write the protocol file in a home folder of their own.
 export MONO_IOMAP=all HOME="$(mktemp -d)"
-timeout 900 xvfb-run -a mono "$pakete/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-  tests/bin/Release/net48/GMapsErzeugen.Tests.exe -parallel none
+timeout 600 xvfb-run -a mono "$pakete/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+  tests/bin/Release/net48/GMapsErzeugen.Tests.exe -parallel none -appdomains required

@@ -70,7 +70,7 @@ Module GeoCoding
         result.lat = "NULL"
         result.lon = "NULL"
         If Trim(slocation).Length > 0 Then
-            Dim sSearch As String = "https://maps.google.com/maps/api/geocode/xml?address=" & ChangeSpace(slocation) & "&sensor=false&key=YOUR_GOOGLE_API_KEY"
+            Dim sSearch As String = My.Settings.GeoCodeURL & "?address=" & ChangeSpace(slocation) & "&sensor=false&key=YOUR_GOOGLE_API_KEY"
             Dim request As WebRequest = WebRequest.Create(sSearch)
             request.Timeout = 30000
             Using response As HttpWebResponse = request.GetResponse

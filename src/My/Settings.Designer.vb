@@ -127,6 +127,15 @@ Namespace My
                 Me("Distrikt") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://maps.google.com/maps/api/geocode/xml")>  _
+        Public ReadOnly Property GeoCodeURL() As String
+            Get
+                Return CType(Me("GeoCodeURL"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
