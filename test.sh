@@ -4,7 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 fehlt=""
-for paket in mono-complete xvfb xauth; do
+for paket in mono-complete xvfb xauth python3-pyftpdlib; do
   dpkg -s "$paket" >/dev/null 2>&1 || fehlt="$fehlt $paket"
 done
 if [ -n "$fehlt" ]; then

@@ -13,7 +13,7 @@ Module modFTP
         Try
             ' True shows the progress dialog, and 500 is the connection timeout in milliseconds.
             My.Computer.Network.UploadFile(Quelldatei, Ziel & LokalDatei, Benutzer, Passwort, True, 500, UICancelOption.DoNothing)
-            MsgBox(LokalDatei & " erfolgriech auf " & Ziel & "hochgeladen!", MsgBoxStyle.Information)
+            MsgBox(LokalDatei & " erfolgreich auf " & Ziel & "hochgeladen!", MsgBoxStyle.Information)
         Catch ex As Exception
             MsgBox("Fehler beim Upload der Datei " & LokalDatei & vbCrLf & ex.Message, MsgBoxStyle.Critical)
         End Try

@@ -34,7 +34,7 @@ Friend Module Dialoge
     ''' that the dialog showed.
     ''' </summary>
     Friend Function DateiWaehlen(name As String, aufruf As Action) As (Ordner As String, Typ As String)
-        Dim ergebnis As (Ordner As String, Typ As String)
+        Dim ergebnis As (Ordner As String, Typ As String) = Nothing
         BeimNaechstenDialog(Sub(f)
                                 Dim felder = f.Controls.OfType(Of ComboBox)().ToList()
                                 Dim typUndName = felder.Where(Function(c) c.GetType() Is GetType(ComboBox)).ToList()
