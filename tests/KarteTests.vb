@@ -70,4 +70,26 @@ Public Class KarteTests
         Assert.DoesNotContain("<h1>", Karte.Seite)
     End Sub
 
+    <Fact>
+    Public Sub FehlendeTabelle_SeiteOhneStellen_MitProtokollzeile()
+        File.Delete(ProtFile())
+        Init(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Daten", "fehlt.xlsx"))
+        Dim datei As String = Path.Combine(Path.GetTempPath(), "GMapsErzeugen.Tests.leer.html")
+        HTMLErzeugen(datei)
+        Assert.DoesNotContain(File.ReadAllLines(datei), Function(z) z.StartsWith("['"))
+        Assert.Contains("Fehler bei Ermittlung der Koordinaten für: : ", File.ReadAllText(ProtFile()))
+    End Sub
+
+    <Fact>
+    Public Sub DebugMarke_WirdGeloescht_AltesDebugProtokollAuch()
+        Dim marke As String = Path.Combine(My.Application.Info.DirectoryPath, "GMapserzeugen.DEBUG")
+        File.WriteAllText(marke, "")
+        File.WriteAllText(DebFile(), "alt")
+        setDebug()
+        Assert.True(DebugFlag)
+        Assert.False(File.Exists(marke))
+        Assert.False(File.Exists(DebFile()))
+        DebugFlag = False
+    End Sub
+
 End Class
