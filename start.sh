@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds and starts the program under Mono, on a virtual display where there is none, with the
-# geocoding stand-in beside it; the stand-in stops when the program ends.
+# geocoding stand-in and the FTP server beside it; both stop when the program ends.
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build src -c Release -nologo -v q

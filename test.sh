@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
-# Installs what a new machine lacks, builds the program and its tests, and runs the tests under
-# Mono on a virtual display.
+# Installs what a new machine lacks, builds the program and its tests, starts the geocoding
+# stand-in and the FTP server, and runs the tests under Mono on a virtual display.
 set -euo pipefail
 cd "$(dirname "$0")"
 fehlt=""
