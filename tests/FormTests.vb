@@ -41,7 +41,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub TabelleWaehlen_SetztSeiteDaneben()
-        Dim tabelle As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Daten", "ov_neu.xlsx")
+        Dim tabelle As String = XLSTests.Datei("ov_neu.xlsx")
         Using f As New frmMain
             f.Show()
             Dim dialog = DateiWaehlen(tabelle, AddressOf f.btnXLSAuswahl.PerformClick)

@@ -2,7 +2,7 @@ Imports System.Configuration
 Imports System.IO
 
 ''' <summary>
-''' Reads ov_neu.xlsx, geocodes it through the stand-in and writes the page, as btnStart_Click
+''' Reads a sheet (ov_neu.xlsx unless named), geocodes it through the stand-in and writes the page, as btnStart_Click
 ''' joins Init and HTMLErzeugen.
 ''' </summary>
 Public Class KarteFixture
@@ -11,13 +11,17 @@ Public Class KarteFixture
     Public ReadOnly Protokoll As String
 
     Public Sub New()
+        Me.New(XLSTests.Datei("ov_neu.xlsx"))
+    End Sub
+
+    Friend Sub New(tabelle As String)
         ' Mono's settings provider looks for the application's configuration beside the entry
         ' assembly, which xunit's AppDomain has none of; the value of this project's app.config
         ' is handed on here.
         Dim eigene = CType(ConfigurationManager.GetSection("applicationSettings/GMapsErzeugen.My.MySettings"), ClientSettingsSection)
         My.Settings("GeoCodeURL") = eigene.Settings.Get("GeoCodeURL").Value.ValueXml.InnerText
         If File.Exists(ProtFile()) Then File.Delete(ProtFile())
-        Init(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Daten", "ov_neu.xlsx"))
+        Init(tabelle)
         frmMain.cmbDistrikt.Text = "F Hessen"
         Dim datei As String = Path.Combine(Path.GetTempPath(), "GMapsErzeugen.Tests.html")
         HTMLErzeugen(datei)
@@ -72,12 +76,9 @@ Public Class KarteTests
 
     <Fact>
     Public Sub FehlendeTabelle_SeiteOhneStellen_MitProtokollzeile()
-        File.Delete(ProtFile())
-        Init(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Daten", "fehlt.xlsx"))
-        Dim datei As String = Path.Combine(Path.GetTempPath(), "GMapsErzeugen.Tests.leer.html")
-        HTMLErzeugen(datei)
-        Assert.DoesNotContain(File.ReadAllLines(datei), Function(z) z.StartsWith("['"))
-        Assert.Contains("Fehler bei Ermittlung der Koordinaten für: : ", File.ReadAllText(ProtFile()))
+        Dim leer As New KarteFixture(XLSTests.Datei("fehlt.xlsx"))
+        Assert.Empty(leer.Stellen)
+        Assert.Contains("Fehler bei Ermittlung der Koordinaten für: : ", leer.Protokoll)
     End Sub
 
     <Fact>

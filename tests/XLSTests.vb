@@ -2,7 +2,7 @@ Imports System.IO
 
 Public Class XLSTests
 
-    Private Shared Function Datei(name As String) As String
+    Friend Shared Function Datei(name As String) As String
         Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Daten", name)
     End Function
 
