@@ -17,7 +17,7 @@ Module GeoCoding
     Function GetGeoData(location As String) As LatLong
         Dim ergebnis As LatLong
         Dim iPos1, iPosLat, iPosLong As Integer
-        Dim sSuch As String = "https://maps.googleapis.com/maps/api/geocode/json?address=" & ChangeSpace(location.Trim()) & "&sensor=false"
+        Dim sSuch As String = "https://maps.googleapis.com/maps/api/geocode/json?address=" & Uri.EscapeDataString(ChangeSpace(location.Trim())) & "&sensor=false"
         ergebnis.lat = "NULL"
         ergebnis.lon = "NULL"
         Dim request As HttpWebRequest = WebRequest.Create(sSuch)
@@ -50,7 +50,9 @@ Module GeoCoding
                     ergebnis.lon = Mid(strJS, iPosLong + 7, iPos1 - iPosLong - 7).Trim()
                 End If
             End If
+            sr.Close()
         End If
+        If response IsNot Nothing Then response.Close()
         ' A position of 0/0, or text that Val cannot read as a number, counts as not found.
         If Val(ergebnis.lat) = 0 And Val(ergebnis.lon) = 0 Then
             ergebnis.lat = "NULL"
@@ -70,7 +72,7 @@ Module GeoCoding
         result.lat = "NULL"
         result.lon = "NULL"
         If Trim(slocation).Length > 0 Then
-            Dim sSearch As String = My.Settings.GeoCodeURL & "?address=" & ChangeSpace(slocation) & "&sensor=false&key=YOUR_GOOGLE_API_KEY"
+            Dim sSearch As String = My.Settings.GeoCodeURL & "?address=" & Uri.EscapeDataString(ChangeSpace(slocation)) & "&sensor=false&key=YOUR_GOOGLE_API_KEY"
             Dim request As WebRequest = WebRequest.Create(sSearch)
             request.Timeout = 30000
             Using response As HttpWebResponse = request.GetResponse

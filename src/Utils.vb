@@ -182,10 +182,11 @@ L1:
         Return Int(Zeit)
     End Function
     ''' <summary>
-    ''' Zeit is in hours. For 19.5, Int(1170) - 1140 gives 30.
+    ''' Zeit is in hours. For 19.5, Round(1170) - 1140 gives 30. Rounding keeps a time held just
+    ''' below its minute, such as 7:10 as 429.99999999999994 minutes, at that minute.
     ''' </summary>
     Public Function dMinute(Zeit As Double) As Integer
-        Dim d As Double = Int(Zeit * 60)
+        Dim d As Double = Math.Round(Zeit * 60)
         Return d - (Int(Zeit) * 60)
     End Function
 

@@ -1,3 +1,6 @@
+Imports System.Security.Cryptography
+Imports System.Text
+
 Public Class frmMain
 
     Private Sub chkFTP_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkFTP.CheckedChanged
@@ -33,7 +36,13 @@ Public Class frmMain
         frmFTP.Enabled = chkFTP.Checked
         txtFTPServer.Text = My.Settings.FTPServer
         txtBenutzer.Text = My.Settings.FTPBenutzer
-        txtPasswort.Text = My.Settings.FTPPasswort
+        ' The password is stored encrypted for the current user (Sichern); a value saved in plain
+        ' text before that cannot be decrypted and is taken as it stands.
+        Try
+            txtPasswort.Text = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(My.Settings.FTPPasswort), Nothing, DataProtectionScope.CurrentUser))
+        Catch
+            txtPasswort.Text = My.Settings.FTPPasswort
+        End Try
         cmbDistrikt.Text = My.Settings.Distrikt
         Cursor = Cursors.Arrow
     End Sub
@@ -65,7 +74,7 @@ Public Class frmMain
         My.Settings.FTPCheck = chkFTP.Checked
         My.Settings.FTPServer = txtFTPServer.Text
         My.Settings.FTPBenutzer = txtBenutzer.Text
-        My.Settings.FTPPasswort = txtPasswort.Text
+        My.Settings.FTPPasswort = Convert.ToBase64String(ProtectedData.Protect(Encoding.UTF8.GetBytes(txtPasswort.Text), Nothing, DataProtectionScope.CurrentUser))
         My.Settings.Distrikt = cmbDistrikt.Text
         My.Settings.Save()
     End Sub

@@ -29,6 +29,21 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub Sichern_PasswortVerschluesselt_KommtBeimNaechstenStartWieder()
+        Using f As New frmMain
+            f.Show()
+            f.txtPasswort.Text = "geheim"
+            f.GetType().GetMethod("Sichern", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+        End Using
+        My.Settings.Reload()
+        Assert.DoesNotContain("geheim", My.Settings.FTPPasswort)
+        Using f As New frmMain
+            f.Show()
+            Assert.Equal("geheim", f.txtPasswort.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FTPHaken_SchaltetGruppe()
         Using f As New frmMain
             f.Show()

@@ -39,6 +39,8 @@ Public Class XLSTests
         End With
         Assert.Equal("18:00 UTC", Daten(1).TreffZeit)
         Assert.Equal("Gasthaus Ma`Loa", Daten(1).TreffOrt)
+        ' 19:40 is held as 0.8194444444444444 days, just below 1180 minutes.
+        Assert.Equal("19:40", Daten(2).TreffZeit)
     End Sub
 
     <Fact>
