@@ -26,7 +26,7 @@ Partial Class frmMain
         Me.txtXLSDatei = New System.Windows.Forms.TextBox()
         Me.txtHTMLDatei = New System.Windows.Forms.TextBox()
         Me.lblXLS = New System.Windows.Forms.Label()
-        Me.lblICS = New System.Windows.Forms.Label()
+        Me.lblHTML = New System.Windows.Forms.Label()
         Me.chkFTP = New System.Windows.Forms.CheckBox()
         Me.frmFTP = New System.Windows.Forms.GroupBox()
         Me.txtPasswort = New System.Windows.Forms.TextBox()
@@ -37,7 +37,7 @@ Partial Class frmMain
         Me.lblFTP = New System.Windows.Forms.Label()
         Me.btnStart = New System.Windows.Forms.Button()
         Me.btnXLSAuswahl = New System.Windows.Forms.Button()
-        Me.btnICSAuswahl = New System.Windows.Forms.Button()
+        Me.btnHTMLAuswahl = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Status = New System.Windows.Forms.Label()
         Me.cmbDistrikt = New System.Windows.Forms.ComboBox()
@@ -68,14 +68,14 @@ Partial Class frmMain
         Me.lblXLS.TabIndex = 2
         Me.lblXLS.Text = "OV-Daten als EXCEL-Tabelle"
         '
-        'lblICS
+        'lblHTML
         '
-        Me.lblICS.AutoSize = True
-        Me.lblICS.Location = New System.Drawing.Point(36, 100)
-        Me.lblICS.Name = "lblICS"
-        Me.lblICS.Size = New System.Drawing.Size(119, 13)
-        Me.lblICS.TabIndex = 3
-        Me.lblICS.Text = "Google Maps als HTML"
+        Me.lblHTML.AutoSize = True
+        Me.lblHTML.Location = New System.Drawing.Point(36, 100)
+        Me.lblHTML.Name = "lblHTML"
+        Me.lblHTML.Size = New System.Drawing.Size(119, 13)
+        Me.lblHTML.TabIndex = 3
+        Me.lblHTML.Text = "Google Maps als HTML"
         '
         'chkFTP
         '
@@ -171,14 +171,14 @@ Partial Class frmMain
         Me.btnXLSAuswahl.Text = "..."
         Me.btnXLSAuswahl.UseVisualStyleBackColor = True
         '
-        'btnICSAuswahl
+        'btnHTMLAuswahl
         '
-        Me.btnICSAuswahl.Location = New System.Drawing.Point(799, 97)
-        Me.btnICSAuswahl.Name = "btnICSAuswahl"
-        Me.btnICSAuswahl.Size = New System.Drawing.Size(45, 20)
-        Me.btnICSAuswahl.TabIndex = 8
-        Me.btnICSAuswahl.Text = "..."
-        Me.btnICSAuswahl.UseVisualStyleBackColor = True
+        Me.btnHTMLAuswahl.Location = New System.Drawing.Point(799, 97)
+        Me.btnHTMLAuswahl.Name = "btnHTMLAuswahl"
+        Me.btnHTMLAuswahl.Size = New System.Drawing.Size(45, 20)
+        Me.btnHTMLAuswahl.TabIndex = 8
+        Me.btnHTMLAuswahl.Text = "..."
+        Me.btnHTMLAuswahl.UseVisualStyleBackColor = True
         '
         'Label1
         '
@@ -227,12 +227,12 @@ Partial Class frmMain
         Me.Controls.Add(Me.cmbDistrikt)
         Me.Controls.Add(Me.Status)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.btnICSAuswahl)
+        Me.Controls.Add(Me.btnHTMLAuswahl)
         Me.Controls.Add(Me.btnXLSAuswahl)
         Me.Controls.Add(Me.btnStart)
         Me.Controls.Add(Me.frmFTP)
         Me.Controls.Add(Me.chkFTP)
-        Me.Controls.Add(Me.lblICS)
+        Me.Controls.Add(Me.lblHTML)
         Me.Controls.Add(Me.lblXLS)
         Me.Controls.Add(Me.txtHTMLDatei)
         Me.Controls.Add(Me.txtXLSDatei)
@@ -250,12 +250,12 @@ Partial Class frmMain
     Friend WithEvents txtXLSDatei As System.Windows.Forms.TextBox
     Friend WithEvents txtHTMLDatei As System.Windows.Forms.TextBox
     Friend WithEvents lblXLS As System.Windows.Forms.Label
-    Friend WithEvents lblICS As System.Windows.Forms.Label
+    Friend WithEvents lblHTML As System.Windows.Forms.Label
     Friend WithEvents chkFTP As System.Windows.Forms.CheckBox
     Friend WithEvents frmFTP As System.Windows.Forms.GroupBox
     Friend WithEvents btnStart As System.Windows.Forms.Button
     Friend WithEvents btnXLSAuswahl As System.Windows.Forms.Button
-    Friend WithEvents btnICSAuswahl As System.Windows.Forms.Button
+    Friend WithEvents btnHTMLAuswahl As System.Windows.Forms.Button
     Friend WithEvents txtPasswort As System.Windows.Forms.TextBox
     Friend WithEvents txtBenutzer As System.Windows.Forms.TextBox
     Friend WithEvents txtFTPServer As System.Windows.Forms.TextBox

@@ -9,13 +9,13 @@ Public Class frmMain
 
     Private Sub btnXLSAuswahl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnXLSAuswahl.Click
         txtXLSDatei.Text = HoleDateinamen(get_path_only(txtXLSDatei.Text), "Excel-Datei|*.xlsx;*.xls", True)
-        Dim HTMLDatei As String = GetExt(txtXLSDatei.Text)
+        Dim Endung As String = GetExt(txtXLSDatei.Text)
         ' Cuts the extension's length off the end and appends "html", so the page keeps the
         ' sheet's folder and base name.
-        txtHTMLDatei.Text = Strings.Left(txtXLSDatei.Text, txtXLSDatei.Text.Length - HTMLDatei.Length) & "html"
+        txtHTMLDatei.Text = Strings.Left(txtXLSDatei.Text, txtXLSDatei.Text.Length - Endung.Length) & "html"
     End Sub
 
-    Private Sub btnICSAuswahl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnICSAuswahl.Click
+    Private Sub btnHTMLAuswahl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHTMLAuswahl.Click
         Dim Pfad As String
         Pfad = get_path_only(txtHTMLDatei.Text)
         ' If the HTML path has no folder, the dialog opens in the Excel file's folder.

@@ -73,7 +73,7 @@ Public Class FormTests
             f.Show()
             f.txtHTMLDatei.Text = ""
             f.txtXLSDatei.Text = ordner & "\ov_neu.xlsx"
-            Dim dialog = DateiWaehlen("neu.html", AddressOf f.btnICSAuswahl.PerformClick)
+            Dim dialog = DateiWaehlen("neu.html", AddressOf f.btnHTMLAuswahl.PerformClick)
             Assert.Equal("Daten", dialog.Ordner)
             Assert.Equal(ordner & "\neu.html", f.txtHTMLDatei.Text)
         End Using
