@@ -72,7 +72,7 @@ Module GeoCoding
         result.lat = "NULL"
         result.lon = "NULL"
         If Trim(slocation).Length > 0 Then
-            Dim sSearch As String = My.Settings.GeoCodeURL & "?address=" & Uri.EscapeDataString(ChangeSpace(slocation)) & "&sensor=false&key=YOUR_GOOGLE_API_KEY"
+            Dim sSearch As String = My.Settings.GeoCodeURL & "?address=" & Uri.EscapeDataString(ChangeSpace(slocation)) & "&sensor=false&key=" & GoogleAPIKey
             Dim request As WebRequest = WebRequest.Create(sSearch)
             request.Timeout = 30000
             Using response As HttpWebResponse = request.GetResponse

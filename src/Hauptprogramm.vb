@@ -18,7 +18,7 @@ Module Hauptprogramm
     Ausgabe("        padding: 0px", False)
     Ausgabe("  }", False)
     Ausgabe("    </style>", False)
-    Ausgabe("    <script src=""http://maps.google.com/maps/api/js?v=3.exp&sensor=false&key=YOUR_GOOGLE_API_KEY""></script>", False)
+    Ausgabe("    <script src=""http://maps.google.com/maps/api/js?v=3.exp&sensor=false&key=" & GoogleAPIKey & """></script>", False)
     Ausgabe("    <script type=""text/javascript"">", False)
     Ausgabe("	var infowindow = null;", False)
     Ausgabe("    function initialize() {", False)

@@ -18,7 +18,7 @@ Module Utils
     End Sub
     Public Function ProtFile() As String
         ' DelSpace removes the blanks, so the file is named "GMapserzeugen.protokoll.txt".
-        Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & DelSpace("GMaps erzeugen.protokoll.txt")
+        Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & DelSpace(ProtName)
     End Function
     Public Sub DebProt(sZeile As String)
         If DebugFlag = False Then Exit Sub
@@ -27,7 +27,7 @@ Module Utils
         File.AppendAllLines(DebFile, saErg, System.Text.Encoding.UTF8)
     End Sub
     Public Function DebFile() As String
-        Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & DelSpace("GMaps erzeugen.DEBUG.txt")
+        Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & DelSpace(DEBUGPROT)
     End Function
 
     ''' <summary>
@@ -35,9 +35,9 @@ Module Utils
     ''' the flag lasts for this run only, and the old debug log is cleared.
     ''' </summary>
     Public Sub setDebug()
-        DebugFlag = Dir(My.Application.Info.DirectoryPath & "\" & DelSpace("GMaps erzeugen.DEBUG")) <> ""
+        DebugFlag = Dir(My.Application.Info.DirectoryPath & "\" & DelSpace(DEBUGFILE)) <> ""
         If DebugFlag Then
-            Kill(My.Application.Info.DirectoryPath & "\" & DelSpace("GMaps erzeugen.DEBUG"))
+            Kill(My.Application.Info.DirectoryPath & "\" & DelSpace(DEBUGFILE))
             If Dir(DebFile) <> "" Then Kill(DebFile)
         End If
 
@@ -55,7 +55,7 @@ Module Utils
         End If
     End Sub
     Public Function AusgabeFile() As String
-        Dim sName As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\GMaps erzeugen.html"
+        Dim sName As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & OutFile
         ' A non-empty HTMLFileName overrides the default. The default name keeps its blank.
         If HTMLFileName.Length > 0 Then sName = HTMLFileName
         Return sName

@@ -26,7 +26,7 @@ Public Class frmMain
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Cursor = Cursors.AppStarting
-        Me.Text = "GMaps erzeugen (20150712.2056)"
+        Me.Text = PROGNAME & " (" & VERSIONSDATUM & ")"
 
         txtXLSDatei.Text = My.Settings.XLSDatei
         txtHTMLDatei.Text = My.Settings.HTMLDatei
