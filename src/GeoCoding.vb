@@ -81,7 +81,6 @@ Module GeoCoding
                         Dim dsLocationData As DataSet = New DataSet()
                         dsLocationData.ReadXml(sr)
                         Dim dtResult As DataTable = New DataTable()
-                        Dim dtGeometry As DataTable = New DataTable()
                         dtResult.Columns.AddRange(New DataColumn(3) {New DataColumn("Id", GetType(Integer)), New DataColumn("Address", GetType(String)), New DataColumn("Latitude", GetType(String)), New DataColumn("Longitude", GetType(String))})
                         ' Without a result element, Tables("result") is Nothing, and the
                         ' NullReferenceException caught below leaves both fields "NULL".
@@ -108,7 +107,6 @@ Module GeoCoding
                         Catch ex As InvalidOperationException
                         Catch ex As NullReferenceException
                         End Try
-                        dtGeometry.Dispose()
                         dtResult.Dispose()
                         dsLocationData.Dispose()
                         sr.Close()
